@@ -99,7 +99,6 @@ Public Class frmPlayer
         b_EndOfMedia = False
         b_PlayState = False
         timerDuration.Enabled = False
-        axWMP.Ctlcontrols.currentPosition = playBar.Value
     End Sub
 
     Private Sub btnPlay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPlay.Click
@@ -115,7 +114,8 @@ Public Class frmPlayer
             Exit Sub
         End If
 
-        axWMP.Ctlcontrols.currentPosition = playBar.Value
+        ' playBar is a percent of the song and currentPosition is in seconds.
+        axWMP.Ctlcontrols.currentPosition = playBar.Value * axWMP.currentMedia.duration / 100
         axWMP.Ctlcontrols.play()
         timerDuration.Enabled = True
         b_PlayState = True
@@ -166,9 +166,9 @@ Public Class frmPlayer
     ''' </summary>
     Function CheckNextMedia(ByVal url As String) As String
 
-        ' This check comes before the repeat check, so on the last item nothing plays next even
-        ' with Repeat ticked. An empty list gives Count - 1 = -1, so it also returns here.
-        If fileIndex >= lstFiles.Items.Count - 1 Then
+        ' Without Repeat nothing plays after the last item; with Repeat the last item plays again.
+        ' An empty list gives Count - 1 = -1, so it returns here either way.
+        If fileIndex > lstFiles.Items.Count - 1 Or (fileIndex = lstFiles.Items.Count - 1 And Not chkRepeat.Checked) Then
             Return Nothing
         ElseIf chkRepeat.Checked = True Then
             b_EndOfMedia = False
@@ -275,8 +275,9 @@ Public Class frmPlayer
 
     Private Sub lstFiles_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstFiles.SelectedIndexChanged
 
-        ' Nothing plays until a URL has been assigned.
-        If axWMP.URL <> "" Then
+        ' Nothing plays until a URL has been assigned. Removing the selected item raises this event
+        ' with nothing selected, and the song that Remove stopped does not play again.
+        If axWMP.URL <> "" And lstFiles.SelectedIndex >= 0 Then
             PlaySong()
         End If
 
