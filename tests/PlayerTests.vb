@@ -11,11 +11,14 @@ Public Class PlayerTests
     ' The form's Music folder, C:\Users\<name>\Music\, as Mono maps it below the working directory.
     Private Const MusicFolder As String = "C:/Users/Music/"
 
-    Private Shared Function NewPlayer(ByVal ParamArray songs() As String) As frmPlayer
+    Shared Sub New()
         IO.Directory.CreateDirectory(MusicFolder)
         For Each song As String In {"long.mp3", "short.mp3"}
             IO.File.Copy(song, MusicFolder & song, True)
         Next
+    End Sub
+
+    Private Shared Function NewPlayer(ByVal ParamArray songs() As String) As frmPlayer
         Dim player As New frmPlayer()
         player.Show()
         player.lstFiles.Items.AddRange(songs)
