@@ -268,9 +268,10 @@ Public Class frmPlayer
 #Region "ListBoxes"
 
     Private Sub lstFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstFiles.Click
-        ' When nothing is selected, the previous fileIndex is kept.
+        ' When nothing is selected, the previous fileIndex is kept, and nothing loads when the list
+        ' no longer holds that item.
         If lstFiles.SelectedIndex >= 0 Then fileIndex = lstFiles.SelectedIndex
-        axWMP.URL = path & lstFiles.Items(fileIndex).ToString
+        If fileIndex < lstFiles.Items.Count Then axWMP.URL = path & lstFiles.Items(fileIndex).ToString
     End Sub
 
     Private Sub lstFiles_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstFiles.SelectedIndexChanged
@@ -308,7 +309,9 @@ Public Class frmPlayer
                 lstFiles.Items.Remove(obj)
             Next
 
-            ' Selecting the first item raises SelectedIndexChanged, which may start playback.
+            ' The loaded song is unloaded, so selecting the first item, which raises
+            ' SelectedIndexChanged, does not start it again.
+            axWMP.URL = ""
             If lstFiles.Items.Count > 0 Then lstFiles.SetSelected(0, True)
 
         End If

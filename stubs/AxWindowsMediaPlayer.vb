@@ -104,18 +104,18 @@ Namespace AxWMPLib
         Public ReadOnly Property Ctlcontrols As New WMPLib.WMPControls()
         Public ReadOnly Property settings As New WMPLib.WMPSettings()
 
-        ''' <summary>Setting it loads the media at that path and starts playing it from 0.</summary>
+        ''' <summary>Setting it loads the media at that path and starts playing it from 0; "" unloads it.</summary>
         Public Property URL As String
             Get
                 Return mediaUrl
             End Get
             Set(ByVal value As String)
                 mediaUrl = value
-                Ctlcontrols.Load(New WMPLib.WMPMedia(ReadDuration(value)))
+                Ctlcontrols.Load(If(value = "", Nothing, New WMPLib.WMPMedia(ReadDuration(value))))
             End Set
         End Property
 
-        ''' <summary>Nothing until a URL has been set.</summary>
+        ''' <summary>Nothing while the URL is empty.</summary>
         Public ReadOnly Property currentMedia As WMPLib.WMPMedia
             Get
                 Return Ctlcontrols.media

@@ -96,6 +96,14 @@ Public Class PlayerTests
     End Sub
 
     <Fact>
+    Public Sub ChooseSong_AClickOnTheEmptyListLoadsNothing()
+        Using player As frmPlayer = NewPlayer()
+            Raise(player.lstFiles, "OnClick")
+            Assert.Equal("", player.axWMP.URL)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Play_StartsFromTheBarsPlaceAndRunsTheTimer()
         Using player As frmPlayer = NewPlayer("long.mp3")
             Choose(player, 0)
@@ -229,11 +237,12 @@ Public Class PlayerTests
 
     <Fact>
     Public Sub Remove_StopsAndTakesTheSelectedSongOffTheList()
-        Using player As frmPlayer = NewPlayer("long.mp3")
+        Using player As frmPlayer = NewPlayer("long.mp3", "short.mp3")
             Choose(player, 0)
             player.btnRemove.PerformClick()
+            ' Selecting the song left does not play the removed one again.
             Assert.Equal(WMPPlayState.wmppsStopped, player.axWMP.playState)
-            Assert.Empty(player.lstFiles.Items)
+            Assert.Equal({"short.mp3"}, player.lstFiles.Items.Cast(Of String)())
         End Using
     End Sub
 
