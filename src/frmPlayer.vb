@@ -276,9 +276,8 @@ Public Class frmPlayer
 
     Private Sub lstFiles_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstFiles.SelectedIndexChanged
 
-        ' Nothing plays until a URL has been assigned. Removing the selected item raises this event
-        ' with nothing selected, and the song that Remove stopped does not play again.
-        If axWMP.URL <> "" And lstFiles.SelectedIndex >= 0 Then
+        ' Nothing plays until a URL has been assigned.
+        If axWMP.URL <> "" Then
             PlaySong()
         End If
 
@@ -300,6 +299,10 @@ Public Class frmPlayer
 
             Dim obj As Object
 
+            ' The loaded song is unloaded, so removing the selected items and selecting the first
+            ' item left, which raise SelectedIndexChanged, do not start it again.
+            axWMP.URL = ""
+
             ' Removing items while looping over SelectedItems would change that collection
             ' mid-loop, so the selected items are copied into an array first and removed from
             ' there.
@@ -309,9 +312,6 @@ Public Class frmPlayer
                 lstFiles.Items.Remove(obj)
             Next
 
-            ' The loaded song is unloaded, so selecting the first item, which raises
-            ' SelectedIndexChanged, does not start it again.
-            axWMP.URL = ""
             If lstFiles.Items.Count > 0 Then lstFiles.SetSelected(0, True)
 
         End If
