@@ -143,7 +143,7 @@ Public Class frmPlayer
         lblTime.Text = axWMP.Ctlcontrols.currentPositionString
         ' Remaining time is shown as mm:ss. For example, duration 245.7 and position 30.2 give
         ' Int(215.5) = 215, which shows as 03:35.
-        lblDuration.Text = Format(CLng(Int(axWMP.currentMedia.duration - axWMP.Ctlcontrols.currentPosition)) \ 60, "00") & ":" & Format(Int(axWMP.currentMedia.duration - axWMP.Ctlcontrols.currentPosition) Mod 60, "00").ToString
+        lblDuration.Text = Format(CLng(Int(axWMP.currentMedia.duration - axWMP.Ctlcontrols.currentPosition)) \ 60, "00") & ":" & Format(Int(axWMP.currentMedia.duration - axWMP.Ctlcontrols.currentPosition) Mod 60, "00")
 
 
         ' StopSong turns the timer off, so this branch normally runs when the player stops on its
@@ -246,7 +246,7 @@ Public Class frmPlayer
 
                 ' The bar value is taken as a fraction of the duration. For example, bar 25 on a
                 ' 240 s song gives 240000 * 0.25 / 1000 = 60 s, rounded to whole seconds by CInt.
-                Dim playBarValue As Double = Convert.ToDouble(playBar.Value) / 100
+                Dim playBarValue As Double = playBar.Value / 100
                 Dim iDur As Integer = Convert.ToInt32(axWMP.currentMedia.duration * 1000)
                 Dim newPos As Integer = CInt((iDur * playBarValue) / 1000)
                 axWMP.Ctlcontrols.currentPosition = newPos
