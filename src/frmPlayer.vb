@@ -22,8 +22,7 @@ Public Class frmPlayer
 
         If TypeOf My.User.CurrentPrincipal Is Security.Principal.WindowsPrincipal Then
             Dim parts() As String = Split(My.User.Name, "\")
-            Dim username As String = parts(1)
-            Return username
+            Return parts(1)
         Else
             Return My.User.Name
         End If
@@ -248,8 +247,7 @@ Public Class frmPlayer
                 ' 240 s song gives 240000 * 0.25 / 1000 = 60 s, rounded to whole seconds by CInt.
                 Dim playBarValue As Double = playBar.Value / 100
                 Dim iDur As Integer = Convert.ToInt32(axWMP.currentMedia.duration * 1000)
-                Dim newPos As Integer = CInt((iDur * playBarValue) / 1000)
-                axWMP.Ctlcontrols.currentPosition = newPos
+                axWMP.Ctlcontrols.currentPosition = CInt((iDur * playBarValue) / 1000)
 
             Else : playBar.Value = 0
 
